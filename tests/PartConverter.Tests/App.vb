@@ -14,6 +14,7 @@ Public Class App
     Public Sub New()
         uiThread = New Thread(Sub() GetType(Main).Assembly.EntryPoint.Invoke(Nothing, {New String() {}}))
         uiThread.SetApartmentState(ApartmentState.STA)
+        uiThread.IsBackground = True
         uiThread.Start()
         Dim deadline = DateTime.Now.AddSeconds(60)
         Do Until Window IsNot Nothing OrElse DateTime.Now > deadline
@@ -21,6 +22,7 @@ Public Class App
             ' Until its handle's thread is known, Invoke runs a call on the calling thread itself.
             Window = Application.OpenForms.OfType(Of Main).FirstOrDefault(Function(f) f.InvokeRequired)
         Loop
+        If Window Is Nothing Then Throw New TimeoutException("PartConverter's main window did not start.")
         ' Taken by the UI thread once Main_Load has returned.
         Window.Invoke(New MethodInvoker(Sub() Return))
     End Sub
