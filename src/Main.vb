@@ -503,13 +503,13 @@ updateFehler:
         gen.roundWriteValuesDegree = CInt(TextBox_Round_WriteDeg.Text)
 
         ''Concentricity tolerance
-        gen.coneAxisTolerance = CInt(TextBox_ConeAxisTolerance.Text)
+        gen.coneAxisTolerance = toDbl(TextBox_ConeAxisTolerance.Text)
         If RadioButton_radii_absolut.Checked Then
             gen.roundRadiusRelative = False
         Else
             gen.roundRadiusRelative = True
         End If
-        gen.roundRadiusValue = toDbl(TextBox_radii_absolut.Text)
+        gen.roundRadiusValue = toDbl(If(gen.roundRadiusRelative, TextBox_radii_relative, TextBox_radii_absolut).Text)
 
         'Create Part instead of particles
         gen.createPartDiameter = toDbl(TextBox_createPartDiameter.Text) * gen.unitConvert
