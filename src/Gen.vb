@@ -741,7 +741,7 @@ nextCone:
                 ' The stored radius is the mean of the cone radius and both ellipse radii.
                 zyl(i).radius = (Radius1 + Radius2 + Radius3) / 3
 
-                If Not (overwriteColour.X = -1 And overwriteColour.Y = -1 And overwriteColour.Z = -1) Then
+                If overwriteColour.X = -1 And overwriteColour.Y = -1 And overwriteColour.Z = -1 Then
                     ' Colour components are read as 0..1 fractions and scaled to 0..255. Example:
                     ' 0.5 gives CInt(127.5) = 128.
                     zyl(i).rgb = New Vector3(CInt(getDbl(cones(i).rgbLine(6)) * 255), CInt(getDbl(cones(i).rgbLine(7)) * 255), CInt(getDbl(cones(i).rgbLine(8)) * 255))
@@ -1022,7 +1022,7 @@ nextStuff:
         If (overwriteColour.X = -1 And overwriteColour.Y = -1 And overwriteColour.Z = -1) Then
             objFile.WriteLine("// PC_overwriteRGB='0;" & Main.P(overwriteColour.X) & ";" & Main.P(overwriteColour.Y) & ";" & Main.P(overwriteColour.Z) & "'")
         Else
-            objFile.WriteLine("// PC_overwriteRGB='1;" & Main.TextBox_r.Text & ";" & Main.TextBox_r.Text & ";" & Main.TextBox_r.Text & "'")
+            objFile.WriteLine("// PC_overwriteRGB='1;" & Main.TextBox_r.Text & ";" & Main.TextBox_g.Text & ";" & Main.TextBox_b.Text & "'")
         End If
         If Main.CheckBox_removeExistingPartName.Checked Then
             objFile.WriteLine("// PC_overwritePartNames='1'")
@@ -1147,12 +1147,12 @@ nextStuff:
 
                     Dim qroundedRadius As String
                     ' A relative value is a percentage of the radius. Example: radius 10, value 5,
-                    ' unitConvert 1000 gives 10*5/(100*1000) = 0.0005. An absolute value is only
-                    ' converted by unitConvert.
+                    ' unitConvert 1000 gives 10*5/(100*1000) = 0.0005. An absolute value is already
+                    ' in metres.
                     If roundRadiusRelative Then
                         qroundedRadius = PMeter((zylPtc(i).radius) * roundRadiusValue / (100 * unitConvert))
                     Else
-                        qroundedRadius = PMeter(roundRadiusValue / unitConvert)
+                        qroundedRadius = PMeter(roundRadiusValue)
                     End If
 
                     objFile.WriteLine("*setParticles, name='" & name & "', cylinder(" & PMeter(zylPtc(i).radius / unitConvert) & ";" & PMeter(zylPtc(i).hoehe / unitConvert) &
