@@ -9,6 +9,8 @@ Public Class App
     Implements IDisposable
 
     Public ReadOnly Window As Main
+    ''' <summary>Each box's text and each check and radio button's state, by name, as the window started.</summary>
+    Public ReadOnly AtStart As New Dictionary(Of String, String)
     Private ReadOnly uiThread As Thread
 
     Public Sub New()
@@ -24,7 +26,16 @@ Public Class App
         Loop
         If Window Is Nothing Then Throw New TimeoutException("PartConverter's main window did not start.")
         ' Taken by the UI thread once Main_Load has returned.
-        Window.Invoke(New MethodInvoker(Sub() Return))
+        Window.Invoke(New MethodInvoker(Sub() Record(Window)))
+    End Sub
+
+    Private Sub Record(parent As Control)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is TextBox Then AtStart(c.Name) = c.Text
+            If TypeOf c Is CheckBox Then AtStart(c.Name) = CType(c, CheckBox).Checked
+            If TypeOf c Is RadioButton Then AtStart(c.Name) = CType(c, RadioButton).Checked
+            Record(c)
+        Next
     End Sub
 
     ''' <summary>

@@ -11,10 +11,10 @@ Public Class MainTests
     <Fact>
     Public Sub StartsThroughTheVersionCheckWithDefaults()
         Assert.Equal("PartConverter - by Branedex - 1.05 (beta) - 03/2020", w.Text)
-        Assert.True(w.RadioButton_Sat_m.Checked)
-        Assert.Equal({"0.2", "1", "1", "0.0001", "10", "5", "5"},
-                     {w.TextBox_createPartDiameter.Text, w.TextBox_createParticleAmount.Text, w.TextBox_StartID.Text,
-                      w.TextBox_ConeAxisTolerance.Text, w.TextBox_Round_Input.Text, w.TextBox_Round_WriteM.Text, w.TextBox_Round_WriteDeg.Text})
+        Dim started = app.AtStart
+        Assert.Equal({"True", "0.2", "1", "1", "0.0001", "10", "5", "5"},
+                     {started!RadioButton_Sat_m, started!TextBox_createPartDiameter, started!TextBox_createParticleAmount, started!TextBox_StartID,
+                      started!TextBox_ConeAxisTolerance, started!TextBox_Round_Input, started!TextBox_Round_WriteM, started!TextBox_Round_WriteDeg})
     End Sub
 
     <Fact>
