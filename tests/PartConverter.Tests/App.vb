@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Reflection
 Imports System.Threading
 
@@ -9,8 +10,10 @@ Public Class App
     Implements IDisposable
 
     Public ReadOnly Window As Main
-    ''' <summary>Each box's text and each check and radio button's state, by name, as the window started.</summary>
-    Public ReadOnly AtStart As New Dictionary(Of String, String)
+    ''' <summary>The settings as the window started (see State).</summary>
+    Public ReadOnly AtStart As Dictionary(Of String, String)
+    ''' <summary>A folder of this run's own, removed at its end.</summary>
+    Public ReadOnly Temp As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
     Private ReadOnly uiThread As Thread
 
     Public Sub New()
@@ -26,17 +29,27 @@ Public Class App
         Loop
         If Window Is Nothing Then Throw New TimeoutException("PartConverter's main window did not start.")
         ' Taken by the UI thread once Main_Load has returned.
-        Window.Invoke(New MethodInvoker(Sub() Record(Window)))
+        AtStart = CType(Window.Invoke(New Func(Of Dictionary(Of String, String))(AddressOf State)), Dictionary(Of String, String))
     End Sub
 
-    Private Sub Record(parent As Control)
-        For Each c As Control In parent.Controls
-            If TypeOf c Is TextBox Then AtStart(c.Name) = c.Text
-            If TypeOf c Is CheckBox Then AtStart(c.Name) = CType(c, CheckBox).Checked
-            If TypeOf c Is RadioButton Then AtStart(c.Name) = CType(c, RadioButton).Checked
-            Record(c)
-        Next
-    End Sub
+    ''' <summary>Each box's text and each check and radio button's state, by name.</summary>
+    Public Function State() As Dictionary(Of String, String)
+        Dim values As New Dictionary(Of String, String)
+        Dim record As Action(Of Control) = Sub(parent)
+                                               For Each c As Control In parent.Controls
+                                                   If TypeOf c Is TextBox Then values(c.Name) = c.Text
+                                                   If TypeOf c Is CheckBox Then values(c.Name) = CType(c, CheckBox).Checked
+                                                   If TypeOf c Is RadioButton Then values(c.Name) = CType(c, RadioButton).Checked
+                                                   record(c)
+                                               Next
+                                           End Sub
+        record(Window)
+        Return values
+    End Function
+
+    Public Shared Function Data(name As String) As String
+        Return Path.Combine(Path.GetDirectoryName(GetType(App).Assembly.Location), "data", name)
+    End Function
 
     ''' <summary>
     ''' Runs the action on the UI thread. Each modal window it opens is handed to answer (when given)
@@ -72,9 +85,47 @@ Public Class App
         Return texts
     End Function
 
+    ''' <summary>Drops the files on the control as a drag and drop of a user does.</summary>
+    Public Function Drop(target As Control, ParamArray files As String()) As List(Of String)
+        Dim args As New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
+        Return Ui(Sub() GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {args}))
+    End Function
+
+    ''' <summary>An answer to a file dialog: notes the file name it offers, then chooses fileName.</summary>
+    Public Shared Function Choose(fileName As String, Optional offered As List(Of String) = Nothing) As Action(Of Form)
+        Return Sub(dialog)
+                   Dim nameBox = dialog.Controls.OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   offered?.Add(nameBox.Text)
+                   nameBox.Text = fileName
+                   dialog.Controls.OfType(Of Button).Single(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' Sets the defaults, mm units, Amount 3, collision group 1, a SAT file of the tests' data and a
+    ''' new output file, applies change, clicks Analyze &amp; Convert and returns its message boxes, the
+    ''' output file and its lines (Nothing when none was written).
+    ''' </summary>
+    Public Function Generate(change As Action, Optional input As String = "three-cylinders.sat") As (Messages As List(Of String), Output As String, Inp As String())
+        Dim output = Path.Combine(Temp, Guid.NewGuid().ToString() & ".inp")
+        Dim messages = Ui(Sub()
+                              Window.Button_DefaultSettings.PerformClick()
+                              Window.RadioButton_Sat_mm.Checked = True
+                              Window.TextBox_createParticleAmount.Text = "3"
+                              Window.TextBox_CollisionGroup.Text = "1"
+                              Window.TextBox_InputFile.Text = Data(input)
+                              Window.TextBox_OutputFile.Text = output
+                              change()
+                              Window.ButtonGenerate.PerformClick()
+                          End Sub)
+        If Not File.Exists(output) Then Return (messages, output, Nothing)
+        Return (messages, output, File.ReadAllText(output).Split({vbCrLf}, StringSplitOptions.None))
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Window.Invoke(Sub() Window.Close())
         uiThread.Join()
+        Directory.Delete(Temp, True)
     End Sub
 End Class
 

@@ -1,5 +1,3 @@
-Imports System.IO
-
 <Collection("App")>
 Public Class GenerateTests
     Private ReadOnly app As App
@@ -10,31 +8,9 @@ Public Class GenerateTests
         w = app.Window
     End Sub
 
-    ''' <summary>
-    ''' Sets the defaults, mm units, Amount 3, the test's SAT file and a new output file, applies
-    ''' change, clicks Analyze &amp; Convert and returns its message boxes and the INP lines.
-    ''' </summary>
-    Private Function Generate(change As Action, Optional input As String = "three-cylinders.sat") As (Messages As List(Of String), Inp As String())
-        Dim output = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".inp")
-        Dim messages = app.Ui(Sub()
-                                  w.Button_DefaultSettings.PerformClick()
-                                  w.RadioButton_Sat_mm.Checked = True
-                                  w.TextBox_createParticleAmount.Text = "3"
-                                  w.TextBox_CollisionGroup.Text = "1"
-                                  w.TextBox_InputFile.Text = Path.Combine(Path.GetDirectoryName(GetType(GenerateTests).Assembly.Location), "data", input)
-                                  w.TextBox_OutputFile.Text = output
-                                  change()
-                                  w.ButtonGenerate.PerformClick()
-                              End Sub)
-        If Not File.Exists(output) Then Return (messages, Nothing)
-        Dim inp = File.ReadAllText(output)
-        File.Delete(output)
-        Return (messages, inp.Split({vbCrLf}, StringSplitOptions.None))
-    End Function
-
     <Fact>
     Public Sub WritesTheInpOfTheSatFile()
-        Dim r = Generate(Sub() Return)
+        Dim r = app.Generate(Sub() Return)
         Assert.Equal({"Generation finished."}, r.Messages)
         Assert.Equal({
             "////////////////////////////////////// PartConverter SETTINGS //////////////////////////////////////", "",
@@ -65,12 +41,12 @@ Public Class GenerateTests
 
     <Fact>
     Public Sub ColourOverrideTakesTheBoxesAndRoundedRadiusFollowsItsMode()
-        Dim relative = Generate(Sub()
-                                    w.CheckBox_OverwriteColour.Checked = True
-                                    w.TextBox_r.Text = "10" : w.TextBox_g.Text = "20" : w.TextBox_b.Text = "30"
-                                    w.RadioButton_radii_relative.Checked = True
-                                    w.TextBox_radii_relative.Text = "10"
-                                End Sub).Inp
+        Dim relative = app.Generate(Sub()
+                                        w.CheckBox_OverwriteColour.Checked = True
+                                        w.TextBox_r.Text = "10" : w.TextBox_g.Text = "20" : w.TextBox_b.Text = "30"
+                                        w.RadioButton_radii_relative.Checked = True
+                                        w.TextBox_radii_relative.Text = "10"
+                                    End Sub).Inp
         Assert.Contains("// PC_overwriteRGB='1;10;20;30'", relative)
         Assert.Contains("// PC_additionalSettings='a;10;5;5;0.0001;rel;10;0'", relative)
         Dim particle = relative.Single(Function(l) l.StartsWith("*setParticles"))
@@ -78,7 +54,7 @@ Public Class GenerateTests
         Assert.Contains("color(10;20;30)", particle)
         Assert.EndsWith("color(10;20;30)", relative.Single(Function(l) l.StartsWith("*setParts")))
 
-        Dim absolute = Generate(Sub() w.TextBox_radii_absolut.Text = "0.002").Inp
+        Dim absolute = app.Generate(Sub() w.TextBox_radii_absolut.Text = "0.002").Inp
         Assert.Contains("roundedRadius(0.002)", absolute.Single(Function(l) l.StartsWith("*setParticles")))
     End Sub
 
@@ -87,13 +63,13 @@ Public Class GenerateTests
     <InlineData(True, True, "p_r0.005_h0.05_s_1 p_r0.005_h0.05_s_2 p_r0.15_h0.4_s")>
     <InlineData(True, False, "p_1_s p_2_s p_3_s")>
     Public Sub NamesPartsByTheChosenMode(overwriteNames As Boolean, groupSame As Boolean, names As String)
-        Dim inp = Generate(Sub()
-                               w.TextBox_createPartDiameter.Text = "0"
-                               w.TextBox_createParticleAmount.Text = "0"
-                               w.CheckBox_removeExistingPartName.Checked = overwriteNames
-                               w.CheckBox_groupSameZyl.Checked = groupSame
-                               w.TextBox_partNamePre.Text = "p_" : w.TextBox_partNameSu.Text = "_s"
-                           End Sub).Inp
+        Dim inp = app.Generate(Sub()
+                                   w.TextBox_createPartDiameter.Text = "0"
+                                   w.TextBox_createParticleAmount.Text = "0"
+                                   w.CheckBox_removeExistingPartName.Checked = overwriteNames
+                                   w.CheckBox_groupSameZyl.Checked = groupSame
+                                   w.TextBox_partNamePre.Text = "p_" : w.TextBox_partNameSu.Text = "_s"
+                               End Sub).Inp
         Assert.Equal(names.Split(" "c).Select(Function(n) "*addCylinder, name='" & n & "'"),
                      inp.Where(Function(l) l.StartsWith("*addCylinder")).Select(Function(l) l.Substring(0, l.IndexOf("',") + 1)))
     End Sub
@@ -104,10 +80,10 @@ Public Class GenerateTests
     <InlineData("0", "3", "prt prt")>
     <InlineData("1", "0", "ptc ptc")>
     Public Sub SplitsGroupsByDiameterAndAmount(diameter As String, amount As String, types As String)
-        Dim inp = Generate(Sub()
-                               w.TextBox_createPartDiameter.Text = diameter
-                               w.TextBox_createParticleAmount.Text = amount
-                           End Sub).Inp
+        Dim inp = app.Generate(Sub()
+                                   w.TextBox_createPartDiameter.Text = diameter
+                                   w.TextBox_createParticleAmount.Text = amount
+                               End Sub).Inp
         Assert.Equal(types.Split(" "c), inp.Where(Function(l) l.StartsWith("// #")).Select(Function(l) l.Split({"  -  "}, StringSplitOptions.None)(1)))
     End Sub
 
@@ -116,10 +92,10 @@ Public Class GenerateTests
     <InlineData("three-cylinders.sat", "-1", "1", "ABORTED: Start-ID-Nr. must be >=0")>
     <InlineData("three-cylinders.sat", "1", "-1", "ABORTED: Collision Group must be >=0")>
     Public Sub AbortsOnInvalidInput(input As String, startId As String, collisionGroup As String, message As String)
-        Dim r = Generate(Sub()
-                             w.TextBox_StartID.Text = startId
-                             w.TextBox_CollisionGroup.Text = collisionGroup
-                         End Sub, input)
+        Dim r = app.Generate(Sub()
+                                 w.TextBox_StartID.Text = startId
+                                 w.TextBox_CollisionGroup.Text = collisionGroup
+                             End Sub, input)
         Assert.Equal({message}, r.Messages)
         Assert.Null(r.Inp)
     End Sub

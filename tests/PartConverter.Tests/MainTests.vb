@@ -11,10 +11,7 @@ Public Class MainTests
     <Fact>
     Public Sub StartsThroughTheVersionCheckWithDefaults()
         Assert.Equal("PartConverter - by Branedex - 1.05 (beta) - 03/2020", w.Text)
-        Dim started = app.AtStart
-        Assert.Equal({"True", "0.2", "1", "1", "0.0001", "10", "5", "5"},
-                     {started!RadioButton_Sat_m, started!TextBox_createPartDiameter, started!TextBox_createParticleAmount, started!TextBox_StartID,
-                      started!TextBox_ConeAxisTolerance, started!TextBox_Round_Input, started!TextBox_Round_WriteM, started!TextBox_Round_WriteDeg})
+        Assert.Equal(SettingsTests.Defaults, SettingsTests.OfDefaults(app.AtStart))
     End Sub
 
     <Fact>
@@ -24,5 +21,36 @@ Public Class MainTests
         Assert.True(shownLicense.Visible)
         Assert.Contains("Branedex, PartConverter", shownLicense.TextBox_License.Text)
         app.Ui(Sub() shownLicense.Close())
+    End Sub
+
+    <Fact>
+    Public Sub AdditionalSettingsTogglesTheWindowHeight()
+        Dim sizes As New List(Of Size)
+        app.Ui(Sub()
+                   w.Button_AditionalSettings2.PerformClick()
+                   sizes.Add(w.Size)
+                   w.Button_AditionalSettings2.PerformClick()
+                   sizes.Add(w.Size)
+               End Sub)
+        Assert.Equal({New Size(640, 590), New Size(640, 436)}, sizes)
+    End Sub
+
+    <Fact>
+    Public Sub OverwriteColourEnablesTheColourBoxes()
+        Dim enabled As New List(Of Boolean)
+        app.Ui(Sub()
+                   w.CheckBox_OverwriteColour.Checked = True
+                   enabled.AddRange({w.TextBox_r.Enabled, w.TextBox_g.Enabled, w.TextBox_b.Enabled})
+                   w.CheckBox_OverwriteColour.Checked = False
+                   enabled.AddRange({w.TextBox_r.Enabled, w.TextBox_g.Enabled, w.TextBox_b.Enabled})
+               End Sub)
+        Assert.Equal({True, True, True, False, False, False}, enabled)
+    End Sub
+
+    <Fact>
+    Public Sub HelpShowsUsageAndLicenceNote()
+        Dim shown = app.Ui(Sub() w.Button_Help.PerformClick()).Single()
+        Assert.StartsWith("Usage, examples and more:", shown)
+        Assert.EndsWith("This software is licensed; see license agreement for details.", shown)
     End Sub
 End Class
