@@ -133,3 +133,15 @@ End Class
 Public Class AppCollection
     Implements ICollectionFixture(Of App)
 End Class
+
+''' <summary>Tests of the started program's window, which they share.</summary>
+<Collection("App")>
+Public MustInherit Class WindowTests
+    Protected ReadOnly app As App
+    Protected ReadOnly w As Main
+
+    Protected Sub New(app As App)
+        Me.app = app
+        w = app.Window
+    End Sub
+End Class

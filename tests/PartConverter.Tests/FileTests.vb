@@ -1,13 +1,10 @@
 Imports System.IO
 
-<Collection("App")>
 Public Class FileTests
-    Private ReadOnly app As App
-    Private ReadOnly w As Main
+    Inherits WindowTests
 
     Public Sub New(app As App)
-        Me.app = app
-        w = app.Window
+        MyBase.New(app)
     End Sub
 
     <Fact>

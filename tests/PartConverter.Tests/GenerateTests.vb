@@ -1,11 +1,8 @@
-<Collection("App")>
 Public Class GenerateTests
-    Private ReadOnly app As App
-    Private ReadOnly w As Main
+    Inherits WindowTests
 
     Public Sub New(app As App)
-        Me.app = app
-        w = app.Window
+        MyBase.New(app)
     End Sub
 
     <Fact>

@@ -2,10 +2,8 @@ Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Win32
 
-<Collection("App")>
 Public Class SettingsTests
-    Private ReadOnly app As App
-    Private ReadOnly w As Main
+    Inherits WindowTests
 
     ''' <summary>What Button_DefaultSettings_Click sets.</summary>
     Public Shared ReadOnly Defaults As New Dictionary(Of String, String) From {
@@ -17,8 +15,7 @@ Public Class SettingsTests
         {"RadioButton_radii_absolut", "True"}, {"TextBox_radii_relative", "0"}, {"TextBox_radii_absolut", "0"}}
 
     Public Sub New(app As App)
-        Me.app = app
-        w = app.Window
+        MyBase.New(app)
     End Sub
 
     Public Shared Function OfDefaults(state As Dictionary(Of String, String)) As Dictionary(Of String, String)
