@@ -1191,7 +1191,7 @@ nextStuff:
                 ' running number over all parts.
                 If Not removeExistingPartname Then
                     For j = 0 To UBound(partNames)
-                        If zylPrt(i).partname.Equals(partNames(j).s) Then
+                        If zylPrt(i).partname.Equals(partNames(j).s.Replace(" ", "_")) Then
                             If partNames(j).i <> 1 Then
                                 name = "_" & zylPrt(i).partnum.ToString("D" + partNames(j).i.ToString.Length.ToString)
                             Else

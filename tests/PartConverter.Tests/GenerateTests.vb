@@ -56,7 +56,7 @@ Public Class GenerateTests
     End Sub
 
     <Theory>
-    <InlineData(False, True, "p_pin_s_1 p_pin_s_2 p_roller_s")>
+    <InlineData(False, True, "p_pin_s_1 p_pin_s_2 p_guide_roller_s")>
     <InlineData(True, True, "p_r0.005_h0.05_s_1 p_r0.005_h0.05_s_2 p_r0.15_h0.4_s")>
     <InlineData(True, False, "p_1_s p_2_s p_3_s")>
     Public Sub NamesPartsByTheChosenMode(overwriteNames As Boolean, groupSame As Boolean, names As String)
