@@ -660,10 +660,10 @@ nextCone:
 
         ReDim zyl(UBound(cones))
 
-        ' hoehe = -1 marks cones without a part or colour line. Every later step skips them, and
-        ' they are never written.
+        ' hoehe = -1 marks cones without a part or colour line or without two ellipses. Every later
+        ' step skips them, and they are never written.
         For i = 0 To UBound(cones)
-            If cones(i).partLine Is Nothing Or cones(i).rgbLine Is Nothing Then
+            If cones(i).partLine Is Nothing Or cones(i).rgbLine Is Nothing Or cones(i).ell1Line Is Nothing Or cones(i).ell2Line Is Nothing Then
                 zyl(i).hoehe = -1
             End If
         Next

@@ -462,6 +462,9 @@ updateFehler:
                     Exit Sub
                 End If
             End If
+        Else
+            MsgBox("ABORTED: Output - INP-File not valid.")
+            Exit Sub
         End If
 
         'Select length unit of input file
@@ -473,14 +476,14 @@ updateFehler:
         End If
 
         'start-id-nr.
-        gen.startID = CInt(TextBox_StartID.Text)
+        gen.startID = If(IsNumeric(TextBox_StartID.Text), CInt(TextBox_StartID.Text), -1)
         If gen.startID < 0 Then
             MsgBox("ABORTED: Start-ID-Nr. must be >=0")
             Exit Sub
         End If
 
         'Collision group
-        gen.collisionGroup = CInt(TextBox_CollisionGroup.Text)
+        gen.collisionGroup = If(IsNumeric(TextBox_CollisionGroup.Text), CInt(TextBox_CollisionGroup.Text), -1)
         If gen.collisionGroup < 0 Then
             MsgBox("ABORTED: Collision Group must be >=0")
             Exit Sub

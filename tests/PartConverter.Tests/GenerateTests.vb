@@ -1,3 +1,5 @@
+Imports System.IO
+
 Public Class GenerateTests
     Inherits WindowTests
 
@@ -84,14 +86,27 @@ Public Class GenerateTests
         Assert.Equal(types.Split(" "c), inp.Where(Function(l) l.StartsWith("// #")).Select(Function(l) l.Split({"  -  "}, StringSplitOptions.None)(1)))
     End Sub
 
+    <Fact>
+    Public Sub SkipsACylinderWithoutTwoEllipses()
+        Dim sat = Path.Combine(app.Temp, "no-ellipses.sat")
+        File.WriteAllText(sat, File.ReadAllText(App.Data("three-cylinders.sat")).Replace("ellipse-curve $-1 -1 $-1 1", "straight-curve $-1 -1 $-1 1"))
+        Dim r = app.Generate(Sub() Return, sat)
+        Assert.Equal({"nicht alle cones haben 2 ellipsen zugeordnet... cone: 1", "Generation finished."}, r.Messages)
+        Assert.Contains("// qty - total:    2", r.Inp)
+    End Sub
+
     <Theory>
-    <InlineData("missing.sat", "1", "1", "ABORTED: Input - SAT-File not valid.")>
-    <InlineData("three-cylinders.sat", "-1", "1", "ABORTED: Start-ID-Nr. must be >=0")>
-    <InlineData("three-cylinders.sat", "1", "-1", "ABORTED: Collision Group must be >=0")>
-    Public Sub AbortsOnInvalidInput(input As String, startId As String, collisionGroup As String, message As String)
+    <InlineData("missing.sat", "1", "1", Nothing, "ABORTED: Input - SAT-File not valid.")>
+    <InlineData("three-cylinders.sat", "1", "1", "", "ABORTED: Output - INP-File not valid.")>
+    <InlineData("three-cylinders.sat", "-1", "1", Nothing, "ABORTED: Start-ID-Nr. must be >=0")>
+    <InlineData("three-cylinders.sat", "x", "1", Nothing, "ABORTED: Start-ID-Nr. must be >=0")>
+    <InlineData("three-cylinders.sat", "1", "-1", Nothing, "ABORTED: Collision Group must be >=0")>
+    <InlineData("three-cylinders.sat", "1", "x", Nothing, "ABORTED: Collision Group must be >=0")>
+    Public Sub AbortsOnInvalidInput(input As String, startId As String, collisionGroup As String, output As String, message As String)
         Dim r = app.Generate(Sub()
                                  w.TextBox_StartID.Text = startId
                                  w.TextBox_CollisionGroup.Text = collisionGroup
+                                 If output IsNot Nothing Then w.TextBox_OutputFile.Text = output
                              End Sub, input)
         Assert.Equal({message}, r.Messages)
         Assert.Null(r.Inp)
