@@ -309,7 +309,7 @@ nextLoop:
 
                         For l = 0 To UBound(cones(UBound(cones)).coIDs)
                             If Not cones(UBound(cones)).coIDs(l) = Nothing Then
-                                If cones(UBound(cones)).coIDs(l).Equals(file(i - 1, k)) Then
+                                If cones(UBound(cones)).coIDs(l).Equals(coedgeIDs(k)) Then
                                     GoTo nextCoIDs
                                 End If
                             End If
@@ -1049,7 +1049,7 @@ nextStuff:
         objFile.WriteLine("")
         objFile.WriteLine("// PARTCONVERTER - by BRANEDEX - " + Main.versionname + " - " + Main.builddate)
         objFile.WriteLine("")
-        objFile.WriteLine("// Filename:             " & Right(pfadOpen, Len(pfadOpen) - InStrRev(pfadOpen, "/")))
+        objFile.WriteLine("// Filename:             " & Right(pfadOpen, Len(pfadOpen) - InStrRev(pfadOpen.Replace("\", "/"), "/")))
         objFile.WriteLine("// Conversion date:      " & DateTime.Now.ToString())
         objFile.WriteLine("")
 

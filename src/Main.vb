@@ -146,7 +146,7 @@ updateFehler:
         End If
     End Sub
 
-    Private Sub Main_DragDropSettings(sender As Object, e As DragEventArgs) Handles MyBase.DragDrop
+    Private Sub Main_DragDropSettings(sender As Object, e As DragEventArgs)
         Dim files As String() = e.Data.GetData(DataFormats.FileDrop)
         If UBound(files) = 0 Then
             readSettingsFile(files.First())
@@ -288,7 +288,7 @@ updateFehler:
                     ' settingSplit is reused as scratch space for the ";"-separated fields:
                     ' flag;r;g;b, for example "0;192;192;192".
                     settingSplit = Split(settings(i, 1), ";")
-                    If UBound(settingSplit) <> 4 Then
+                    If UBound(settingSplit) = 3 Then
                         Select Case settingSplit(0)
                             Case "0"
                                 CheckBox_OverwriteColour.Checked = False
@@ -315,7 +315,7 @@ updateFehler:
                 Case "nameprefixsufix"
                     ' Fields are prefix;suffix, so ";" sets both to empty.
                     settingSplit = Split(settings(i, 1), ";")
-                    If UBound(settingSplit) <> 2 Then
+                    If UBound(settingSplit) = 1 Then
                         TextBox_partNamePre.Text = settingSplit(0)
                         TextBox_partNameSu.Text = settingSplit(1)
                     Else
@@ -335,7 +335,7 @@ updateFehler:
                     ' The first field "a" names the field layout; any other marker is rejected as
                     ' a different version.
                     If settingSplit(0) = "a" Then
-                        If UBound(settingSplit) <> 8 Then
+                        If UBound(settingSplit) = 7 Then
                             TextBox_Round_Input.Text = CInt(settingSplit(1))
                             TextBox_Round_WriteM.Text = CInt(settingSplit(2))
                             TextBox_Round_WriteDeg.Text = CInt(settingSplit(3))
