@@ -184,7 +184,6 @@ Public Class Gen
         ReDim Preserve partNames(UBound(partNames) - 1)
 
         Dim file(,) As String
-        ReDim file(0, 0)
         ReDim file(UBound(ausgabe), maxAnzahlLeerzeichen)
         For i = 0 To UBound(file)
             For j = 0 To UBound(file, 2)
@@ -680,8 +679,7 @@ nextCone:
                         zyl(i).partname = namePart
                         ' Takes the number after ":#". Example: "bolt:#12" has ":" at position 5
                         ' and length 8, so Right keeps 8-5-1 = 2 characters, "12".
-                        Dim int As Integer = CInt(Right(cones(i).partLine(j), Len(cones(i).partLine(j)) - InStr(cones(i).partLine(j), ":#") - 1))
-                        zyl(i).partnum = int
+                        zyl(i).partnum = CInt(Right(cones(i).partLine(j), Len(cones(i).partLine(j)) - InStr(cones(i).partLine(j), ":#") - 1))
                     End If
                 Next
 

@@ -416,12 +416,10 @@ updateFehler:
     End Function
 
     Public Function toDbl(s As String) As Double
-        Dim d As Double
         ' Both "." and "," become the current culture's decimal separator before the implicit
         ' conversion, so "0.0001" and "0,0001" give the same value. Thousands separators cannot be
         ' used: "1,000.5" turns into a number with two separators and the conversion fails.
-        d = Replace(Replace(s, ".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, 1, -1, CompareMethod.Binary), ",", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, 1, -1, CompareMethod.Binary)
-        toDbl = d
+        toDbl = Replace(Replace(s, ".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, 1, -1, CompareMethod.Binary), ",", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, 1, -1, CompareMethod.Binary)
     End Function
 
 
