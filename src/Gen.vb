@@ -1,4 +1,3 @@
-Imports System.Console
 Imports System.Numerics
 Imports System.Math
 Imports System.Globalization

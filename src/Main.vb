@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32.Registry
 Imports System.Numerics
 Imports System.Net
 Imports System.Security
