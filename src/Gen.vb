@@ -1050,10 +1050,10 @@ nextStuff:
         objFile.WriteLine("// Conversion date:      " & DateTime.Now.ToString())
         objFile.WriteLine("")
 
-        ' maxDigits holds the largest group count. Its digit count is the padding width.
-        Dim maxDigits As Integer = 1
+        ' The largest group count. Its digit count is the padding width.
+        Dim maxQuantity As Integer = 1
         For i = 0 To UBound(zylInfo)
-            If zylInfo(i).i > maxDigits Then maxDigits = zylInfo(i).i
+            If zylInfo(i).i > maxQuantity Then maxQuantity = zylInfo(i).i
         Next
 
         Dim iOtherTypes As Integer = 0
@@ -1061,10 +1061,10 @@ nextStuff:
         objFile.WriteLine("// NR  -  TYPE - QTY -  R / L")
         For i As Integer = 0 To UBound(zylInfo)
 
-            Dim quantityCount As String = zylInfo(i).i.ToString("D" + maxDigits.ToString.Length.ToString)
+            Dim quantityCount As String = zylInfo(i).i.ToString("D" + maxQuantity.ToString.Length.ToString)
 
             ' Leading zeros become spaces. Example: width 3 and count 7 give "007", then "  7".
-            For j As Integer = 1 To maxDigits.ToString.Length
+            For j As Integer = 1 To maxQuantity.ToString.Length
                 If Mid(quantityCount, j, 1) <> "0" Then Exit For
                 quantityCount = quantityCount.Remove(j - 1, 1).Insert(j - 1, " ")
             Next
